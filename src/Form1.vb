@@ -26,8 +26,10 @@ Public Class Form1
 
         ' If the last position isn't visible, reset it to the default value.
         If Not foundVisible Then
-            ' Reset restores every setting, and the bound Location then returns to its default.
+            ' Reset restores every setting; the form is put at the default place as well, since
+            ' Mono's binding does not bring the reset value back to the bound Location.
             My.Settings.Reset()
+            Me.Location = My.Settings.MainFormLocation
         End If
 
         ToolStripStatusLabel1.Text = "-"
@@ -219,7 +221,7 @@ Public Class Form1
         If InStr(sVer, ".") = 0 Then
             Select Case Len(sVer)
                 Case 5
-                    verFix = Strings.Left(sVer, 1) & "."
+                    verFix = "0" & Strings.Left(sVer, 1) & "."
                     verFix = verFix & Mid(sVer, 2, 2) & "."
                     verFix = verFix & Mid(sVer, 4, 2) & ".000"
                 Case 7
