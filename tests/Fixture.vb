@@ -14,7 +14,6 @@ Module Fixture
         Do Until Directory.Exists(Path.Combine(Root, "stubs"))
             Root = Path.GetDirectoryName(Root.TrimEnd("/"c))
         Loop
-        Directory.SetCurrentDirectory(Root)
         Temp = Path.Combine(Path.GetTempPath(), "jmobile-launcher-tests-" & Process.GetCurrentProcess().Id)
         My.Computer.FileSystem.CopyDirectory(Path.Combine(Root, "stubs", "registry"), Path.Combine(Temp, "registry"))
         ' Read by Mono when the registry is first used; inherited by the child processes.
