@@ -6,22 +6,15 @@ Namespace My
 
         Private Shared defaultInstance As MySettings = CType(Global.System.Configuration.ApplicationSettingsBase.Synchronized(New MySettings()), MySettings)
 
+        Shared Sub New()
+            AddHandler My.Application.Shutdown, AddressOf AutoSaveSettings
+        End Sub
+
         Public Shared ReadOnly Property [Default]() As MySettings
             Get
-                If Not addedHandler Then
-                    SyncLock addedHandlerLockObject
-                        If Not addedHandler Then
-                            AddHandler My.Application.Shutdown, AddressOf AutoSaveSettings
-                            addedHandler = True
-                        End If
-                    End SyncLock
-                End If
                 Return defaultInstance
             End Get
         End Property
-
-        Private Shared addedHandler As Boolean
-        Private Shared addedHandlerLockObject As New Object
 
         Private Shared Sub AutoSaveSettings(sender As Global.System.Object, e As Global.System.EventArgs)
             If My.Application.SaveMySettingsOnExit Then
