@@ -122,7 +122,7 @@ Module Fixture
     ' ends the ones that an earlier test left running first.
     Function StartLauncher(ParamArray args As String()) As Process
         EndLaunchers()
-        Dim info As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "JMobileLauncher.exe") & """ " & String.Join(" ", args)) With {.UseShellExecute = False}
+        Dim info As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "JMobileLauncher.exe") & """ " & String.Join(" ", args)) With {.UseShellExecute = False, .RedirectStandardError = True}
         info.EnvironmentVariables("MONO_REGISTRY_PATH") = Path.Combine(Root, "stubs", "registry")
         StartLauncher = Process.Start(info)
         Launchers.Add(StartLauncher)

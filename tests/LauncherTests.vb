@@ -47,10 +47,17 @@ Public Class JobTests
             Xdotool("mousemove", row.X, row.Y, "click --repeat 2 1")
             Assert.Equal(Install("jmobile") & "HMIStudio.exe []", Started())
         End Using
-        Using form As Form1 = NewForm()
-            Xdotool("key --window", form.Handle, "Escape")
-            Assert.True(form.IsDisposed)
-        End Using
+        ' Esc, in a launcher of its own: Mono now and then fails to set the X locale modifiers, says so,
+        ' and its windows then take no Esc; such a launcher is started again.
+        Dim closed As Boolean
+        For attempt As Integer = 1 To 3
+            Dim launcher As Process = StartLauncher()
+            Xdotool("search --sync --onlyvisible --name '^JMobileLauncher - ' key --window %1 Escape")
+            closed = launcher.WaitForExit(5000)
+            EndLaunchers()
+            If closed OrElse Not launcher.StandardError.ReadToEnd().Contains("Could not set X locale modifiers") Then Exit For
+        Next
+        Assert.True(closed)
         Assert.Equal("", Started(0))
     End Sub
 
@@ -88,8 +95,10 @@ Public Class JobTests
     <Fact>
     Public Sub TheWindowOpensWhereItWasLeft()
         Dim launcher As Process = StartLauncher()
-        Xdotool("search --sync --name '^JMobileLauncher - ' windowmove %1 321 234 key --window %1 Escape")
+        ' Left by a double-click on the first row, which starts its install and exits (Esc may not reach it; see above).
+        Xdotool("search --sync --onlyvisible --name '^JMobileLauncher - ' windowmove %1 321 234 mousemove --window %1 100 40 click --repeat 2 1")
         Assert.True(launcher.WaitForExit(10000))
+        Started()
         StartLauncher()
         Assert.Contains("Position: 321,234 ", Xdotool("search --sync --name '^JMobileLauncher - ' getwindowgeometry %1"))
     End Sub
