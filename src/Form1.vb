@@ -49,21 +49,24 @@ Public Class Form1
         End If
 
         For Each subKeyName In regKey.GetSubKeyNames()
-            regValue = regKey.OpenSubKey(subKeyName).GetValue("DisplayName")
+            Dim subKey As RegistryKey = regKey.OpenSubKey(subKeyName)
+            regValue = subKey.GetValue("DisplayName")
 
             ' Keeps entries whose DisplayName starts with "JMobile" and does not contain "Cloud",
             ' or starts with "N-Design".
             If (Strings.Left(regValue, 7) = "JMobile" And InStr(regValue, "Cloud") < 1) Or Strings.Left(regValue, 8) = "N-Design" Then
                 Dim regItem(2) As String
 
-                regItem(0) = verFix(regKey.OpenSubKey(subKeyName).GetValue("DisplayVersion"))
-                regItem(1) = regKey.OpenSubKey(subKeyName).GetValue("InstallLocation")
+                regItem(0) = verFix(subKey.GetValue("DisplayVersion"))
+                regItem(1) = subKey.GetValue("InstallLocation")
 
                 Dim lvItem As New ListViewItem(regItem)
                 ListView1.Items.Add(lvItem)
             End If
 
+            subKey.Close()
         Next
+        regKey.Close()
 
         If ListView1.Items.Count = 0 Then
             Dim regItem(2) As String
@@ -155,7 +158,12 @@ Public Class Form1
 
         Dim bVerFound As Boolean = False
 
+        ToolStripStatusVersion.ResetBackColor()
+
         For Each lvItem As ListViewItem In ListView1.Items
+            ' Clears the lime of a project opened before.
+            lvItem.BackColor = ListView1.BackColor
+
             ' The match is an exact string compare, so it relies on verFix having produced the
             ' same layout on both sides. Every matching row is highlighted, and sAutoStartPath
             ' keeps the last one.
@@ -239,10 +247,12 @@ Public Class Form1
             Dim arstring() As String = {}
             Try
                 arstring = Split(sVer, ".")
+                ' Missing parts count as zero, so "4.5" reads as 4.5.0.0.
+                If UBound(arstring) < 3 Then ReDim Preserve arstring(3)
                 arstring(0) = Strings.Right("0" & arstring(0), 2)
-                arstring(1) = Strings.Right("0" & arstring(1), 2)
-                arstring(2) = Strings.Right("0" & arstring(2), 2)
-                arstring(3) = Strings.Right("00" & arstring(3), 3)
+                arstring(1) = Strings.Right("00" & arstring(1), 2)
+                arstring(2) = Strings.Right("00" & arstring(2), 2)
+                arstring(3) = Strings.Right("000" & arstring(3), 3)
                 verFix = Join(arstring, ".")
             Catch ex As Exception
             End Try

@@ -111,9 +111,9 @@ Public Class RuleTests
     <Fact>
     Public Sub VersionsAreNormalisedAndSortedDescending()
         SetInstalls(False, {"a", "JMobile 5", "45012", "a/"}, {"b", "JMobile 7", "2051045", "b/"}, {"c", "N-Design 8", "10203045", "c/"},
-                    {"d", "JMobile dotted", "4.5.0.7", "d/"}, {"e", "JMobile malformed", "4.5", "e/"})
+                    {"d", "JMobile dotted", "4.5.0.7", "d/"}, {"e", "JMobile malformed", "123456", "e/"}, {"f", "JMobile short", "4.5", "f/"})
         Using form As Form1 = NewForm()
-            Assert.Equal({"10.20.30.045 c/", "04.50.12.000 a/", "04.05.00.007 d/", "02.05.10.045 b/", "00.00.00.000 e/"}, Rows(form))
+            Assert.Equal({"10.20.30.045 c/", "04.50.12.000 a/", "04.05.00.007 d/", "04.05.00.000 f/", "02.05.10.045 b/", "00.00.00.000 e/"}, Rows(form))
         End Using
     End Sub
 
