@@ -107,9 +107,9 @@ Public Class Form1
             ' The extension check is case-sensitive, so ".JPR" is rejected.
             If System.IO.Path.GetExtension(sJpr) <> ".jpr" Then
                 sJpr = ""
-                ' This only shows a message box. The form stays open with no project loaded.
-                MsgAndExit("Incorrect argument!" & vbCrLf & _
-                            "Argument should have path to jpr file")
+                ' The form stays open with no project loaded.
+                ShowMessage("Incorrect argument!" & vbCrLf & _
+                             "Argument should have path to jpr file")
                 Exit Sub
             End If
 
@@ -129,7 +129,7 @@ Public Class Form1
             Try
                 ProjFile.Load(sJpr)
             Catch ex As Exception
-                MsgAndExit("Exception: " & ex.Message)
+                ShowMessage("Exception: " & ex.Message)
                 Exit Sub
             End Try
 
@@ -189,8 +189,8 @@ Public Class Form1
 
     End Sub
 
-    Private Sub MsgAndExit(sMsg)
-        MsgBox(sMsg, , )
+    Private Sub ShowMessage(sMsg)
+        MsgBox(sMsg)
     End Sub
 
     Private Sub ListView1_DoubleClick(sender As Object, e As EventArgs) Handles ListView1.DoubleClick
