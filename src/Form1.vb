@@ -204,7 +204,7 @@ Public Class Form1
     Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
         ' The bar's Maximum is 30, so at the default 100 ms interval the countdown lasts about 3
         ' seconds.
-        If ToolStripProgressBar1.Value < 30 Then
+        If ToolStripProgressBar1.Value < ToolStripProgressBar1.Maximum Then
             ToolStripProgressBar1.Value = ToolStripProgressBar1.Value + 1
         Else
             Timer1.Stop()
