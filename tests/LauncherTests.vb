@@ -1,4 +1,4 @@
-' One test for each of the launcher's jobs (../shared/JOBS.md), through Form1 as My.Application
+' One test for each of the launcher's jobs, through Form1 as My.Application
 ' creates it, or through the built launcher started as a user starts it.
 Public Class JobTests
 

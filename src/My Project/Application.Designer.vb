@@ -1,6 +1,6 @@
 Namespace My
 
-    ' The start: My.Application (supplied by the compiler for MyType WindowsForms) shows Form1 and
+    ' My.Application (supplied by the compiler for MyType WindowsForms) shows Form1 and
     ' saves My.Settings when the program exits.
     Partial Friend Class MyApplication
 
